@@ -54,4 +54,18 @@ Public Class SiteTests
         Next
         Assert.Equal(before, IO.File.ReadAllBytes(Data))
     End Sub
+
+    <Fact>
+    Public Sub AddAppendsItemWithNextId()
+        Dim before = IO.File.ReadAllBytes(Data)
+        Try
+            Dim answer = PostBack("haberekle.aspx", New Dictionary(Of String, String) From {
+                {"baslik", " Ek haber "}, {"detay", "D"}, {"haber_gorun", "1"}, {"ekleyen", "Can"}, {"kaynak", "Ajans"}, {"ekle", "Ekle"}})
+            Dim page = answer.Content.ReadAsStringAsync().Result
+            Assert.Contains("Sitemizde 3 &nbsp;", page)
+            Assert.Contains("<td>3</td><td>Ek haber</td><td>D</td><td>1</td><td>Can</td><td>Ajans</td>", page)
+        Finally
+            IO.File.WriteAllBytes(Data, before)
+        End Try
+    End Sub
 End Class
