@@ -58,7 +58,7 @@ Public Class h_duzenle
                 kaynak.Text = dw.Item(bul).Item("h_kaynak")
             End If
         Catch ex As Exception
-            Response.Write("<br> Hata Meynade Geldi" & ex.Message)
+            Response.Write("<br> Hata Meynade Geldi" & Server.HtmlEncode(ex.Message))
         End Try
 
 

@@ -28,6 +28,7 @@ Public Class SiteTests
             Assert.Contains(value, page)
         Next
         Assert.Contains("Hata Meynade Geldi", Client.GetStringAsync("h_duzenle.aspx?id=9").Result)
+        Assert.Contains("&quot;abc&quot;", Client.GetStringAsync("h_duzenle.aspx?id=abc").Result)
     End Sub
 
     <Fact>
