@@ -31,9 +31,10 @@ Public Class _default
         Dim Haber_Listesi As New DataSet
         Dim dw As DataView
         Dim sec As Short
-        sec = CShort(Request.QueryString("tur"))
+        Short.TryParse(Request.QueryString("tur"), sec)
 
-        Haber_Listesi.ReadXml(Server.MapPath("haber.xml"))
+        Haber_Listesi.Tables.Add("thaber").Columns.Add("h_id", GetType(Integer))
+        Haber_Listesi.ReadXml(Server.MapPath("haber.xml"), XmlReadMode.InferSchema)
         Haber_Sayisi.Text = "Sitemizde " & Haber_Listesi.Tables("thaber").Rows.Count.ToString() & " &nbsp;Haber Bulunmaktadir"
         dw = New DataView(Haber_Listesi.Tables("thaber"))
         dw.Sort = "h_id"
