@@ -71,8 +71,6 @@ Public Class h_duzenle
             ds.ReadXml(MapPath("haber.xml"))
             Dim dc As DataColumn
             Dim dr As DataRow
-            Dim dt As DataTable
-            dt = ds.Tables("thaber")
             dc = ds.Tables("thaber").Columns("h_id")
             Dim pk(1) As DataColumn
             pk(0) = dc
