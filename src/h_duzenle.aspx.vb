@@ -79,11 +79,11 @@ Public Class h_duzenle
             If (ds.Tables("thaber").Rows.Contains(tid.Text)) Then
                 dr = ds.Tables("thaber").Rows.Find(tid.Text)
                 ds.Tables("thaber").BeginInit()
-                dr("h_baslik") = txtduzenle.txtduzenle((baslik))
-                dr("h_detay") = txtduzenle.txtduzenle((detay))
-                dr("h_gorun") = txtduzenle.txtduzenle((haber_gorun))
-                dr("h_kaynak") = txtduzenle.txtduzenle((kaynak))
-                dr("h_ekleyen") = txtduzenle.txtduzenle((ekleyen))
+                dr("h_baslik") = txtduzenle.txtduzenle(baslik)
+                dr("h_detay") = txtduzenle.txtduzenle(detay)
+                dr("h_gorun") = txtduzenle.txtduzenle(haber_gorun)
+                dr("h_kaynak") = txtduzenle.txtduzenle(kaynak)
+                dr("h_ekleyen") = txtduzenle.txtduzenle(ekleyen)
                 ds.Tables("thaber").EndInit()
                 ds.WriteXml(MapPath("haber.xml"))
 
@@ -91,7 +91,7 @@ Public Class h_duzenle
 
             Response.Redirect("haberekle.aspx")
         Catch ex As Exception
-            Response.Write("<br>" & ex.Message.ToString)
+            Response.Write("<br>" & ex.Message)
 
         End Try
 

@@ -18,11 +18,11 @@ Public Class haberekle
             enbuyuk = Math.Max(enbuyuk, CInt(satir("h_id")))
         Next
         dr("h_id") = enbuyuk + 1
-        dr("h_baslik") = txtduzenle.txtduzenle((baslik))
-        dr("h_detay") = txtduzenle.txtduzenle((detay))
-        dr("h_gorun") = txtduzenle.txtduzenle((haber_gorun))
-        dr("h_kaynak") = txtduzenle.txtduzenle((kaynak))
-        dr("h_ekleyen") = txtduzenle.txtduzenle((ekleyen))
+        dr("h_baslik") = txtduzenle.txtduzenle(baslik)
+        dr("h_detay") = txtduzenle.txtduzenle(detay)
+        dr("h_gorun") = txtduzenle.txtduzenle(haber_gorun)
+        dr("h_kaynak") = txtduzenle.txtduzenle(kaynak)
+        dr("h_ekleyen") = txtduzenle.txtduzenle(ekleyen)
         ds.Tables("thaber").Rows.Add(dr)
         ds.WriteXml(MapPath("haber.xml"))
         Response.Redirect("webform1.aspx")
